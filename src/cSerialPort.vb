@@ -5,6 +5,9 @@ Public Class cSerialPort
         On Error GoTo L0
 
         iNumPreambules = 0
+        ' A reply that timed out part-way leaves its bytes behind; each exchange starts empty.
+        iCounterByteRX = 0
+        sBufferRx = ""
 
         If o_SerialPort.IsOpen = False Then
             SettingComm()
@@ -13,15 +16,17 @@ Public Class cSerialPort
 
         ' Code page 28591 maps each character 0 to 255 to one byte of the same value.
         o_SerialPort.Encoding = System.Text.Encoding.GetEncoding(28591)
+        ' Made before the write, so that a reply that comes back at once finds it.
+        smpSlotTime = New System.Threading.Semaphore(0, 3)
         o_SerialPort.Write(Valor_Frame)
 
         ' The wait ends when BuildMessage releases the semaphore on a complete reply, or after
         ' 3000 ms.
-        smpSlotTime = New System.Threading.Semaphore(0, 3)
         smpSlotTime.WaitOne(3000, True)
 
         Exit Sub
 L0:
+        MsgBox(Err.Description, MsgBoxStyle.Critical, "Message Error - Method: SendData")
     End Sub
 
     Sub SettingComm()

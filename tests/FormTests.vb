@@ -50,6 +50,14 @@ Public Class FormTests
                 frm.btnSend.PerformClick()
                 Assert.Equal("06 80 00 02 00 00 84", frm.txtReply.Text)
 
+                ' A reply shorter than the length given times out, and its bytes don't lead the next.
+                frm.txtLength.Text = "8"
+                frm.btnSend.PerformClick()
+                Assert.Equal("", frm.txtReply.Text)
+                frm.txtLength.Text = "7"
+                frm.btnSend.PerformClick()
+                Assert.Equal("06 80 00 02 00 00 84", frm.txtReply.Text)
+
                 ' A wrong checksum gets no reply: Reply is empty once SendData stops waiting.
                 frm.txtFrame.Text = "FF FF FF FF FF 02 80 00 00 83"
                 frm.btnSend.PerformClick()

@@ -43,7 +43,7 @@ Module HartDevice
             Next
             If NextByte() <> Checksum(lRequest) Then Continue Do
 
-            ' cSerialPort waits for the reply only after it has written the request.
+            ' A reply takes about 100 ms on the loop.
             Threading.Thread.Sleep(100)
 
             lReply = New List(Of Byte) From {byDelimiter Or CByte(&H4)}
