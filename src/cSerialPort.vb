@@ -103,9 +103,6 @@ L0:
     End Sub
 
     Public Sub BuildMessage(ByVal sByteRx As String)
-        Dim sRet As String = ""
-        Dim sDelimiter As String = ""
-
         ' A reply is complete on the byte that arrives once the counter reaches iByteCountRX, so
         ' it holds iByteCountRX + 1 bytes. With iByteCountRX = 4, five bytes give "01 02 03 04
         ' 05".
