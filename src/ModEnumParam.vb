@@ -1,7 +1,4 @@
 Option Explicit On
-Imports System.Text.ASCIIEncoding
-Imports System.Threading.Thread
-Imports System.BitConverter
 
 Module ModEnumParam
 
