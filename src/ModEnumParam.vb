@@ -83,85 +83,84 @@ Module ModEnumParam
 
     ''' <summary>
     ''' Inverse of GetSensor. Each name here must match the string GetSensor returns exactly, or a
-    ''' name read from the device will not map back to its code. Returns an Object holding a String,
-    ''' and "" for an unknown name.
+    ''' name read from the device will not map back to its code. Returns "" for an unknown name.
     ''' </summary>
-    Function SetSensor(ByVal sSensor As String)
-        Dim iSensor As Object = ""
+    Function SetSensor(ByVal sSensor As String) As String
+        Dim sSensorCode As String = ""
 
         Select Case sSensor
             Case "Ohm_400"
-                iSensor = "01"
+                sSensorCode = "01"
 
             Case "Pt100_IEC_385"
-                iSensor = "0C"
+                sSensorCode = "0C"
 
             Case "Pt100_JIS_3916"
-                iSensor = "10"
+                sSensorCode = "10"
 
             Case "Ni_120_ED7"
-                iSensor = "3F"
+                sSensorCode = "3F"
 
             Case "mV_100"
-                iSensor = "81"
+                sSensorCode = "81"
 
             Case "Tc_W5_ASTM"
-                iSensor = "84"
+                sSensorCode = "84"
 
             Case "Tc_W3_ASTM"
-                iSensor = "85"
+                sSensorCode = "85"
 
             Case "Tc_E_IEC"
-                iSensor = "86"
+                sSensorCode = "86"
 
             Case "Tc_J_IEC"
-                iSensor = "88"
+                sSensorCode = "88"
 
             Case "Tc_K_IEC"
-                iSensor = "89"
+                sSensorCode = "89"
 
             Case "Tc_N_IEC"
-                iSensor = "8A"
+                sSensorCode = "8A"
 
             Case "Tc_R_IEC"
-                iSensor = "8B"
+                sSensorCode = "8B"
 
             Case "Tc_S_IEC"
-                iSensor = "8C"
+                sSensorCode = "8C"
 
             Case "Tc_T_IEC"
-                iSensor = "8D"
+                sSensorCode = "8D"
 
             Case "Tc_L_DIN"
-                iSensor = "8E"
+                sSensorCode = "8E"
 
             Case "Tc_U_DIN"
-                iSensor = "8F"
+                sSensorCode = "8F"
 
         End Select
 
-        Return iSensor
+        Return sSensorCode
     End Function
 
     ''' <summary>
     ''' Inverse of GetWires. An unknown label gives "" instead of a code.
     ''' </summary>
-    Function SetWires(ByVal sWires As String)
-        Dim iWires As Object = ""
+    Function SetWires(ByVal sWires As String) As String
+        Dim sWiresCode As String = ""
 
         Select Case sWires
             Case "Two Wires"
-                iWires = "02"
+                sWiresCode = "02"
 
             Case "Three Wires"
-                iWires = "03"
+                sWiresCode = "03"
 
             Case "Four Wires"
-                iWires = "04"
+                sWiresCode = "04"
 
         End Select
 
-        Return iWires
+        Return sWiresCode
     End Function
 
     ''' <summary>
@@ -194,33 +193,33 @@ Module ModEnumParam
         Return sUNIT
     End Function
 
-    Function SetUnit(ByVal sUnit As String)
-        Dim iUnit As Object = ""
+    Function SetUnit(ByVal sUnit As String) As String
+        Dim sUnitCode As String = ""
 
         Select Case sUnit
             ' The masculine ordinal º looks like the degree sign, so both are accepted. A round
             ' trip through GetUnit gives back °.
             Case "°C", "ºC"
-                iUnit = "20"
+                sUnitCode = "20"
 
             Case "°F", "ºF"
-                iUnit = "21"
+                sUnitCode = "21"
 
             Case "°R", "ºR"
-                iUnit = "22"
+                sUnitCode = "22"
 
             Case "K"
-                iUnit = "23"
+                sUnitCode = "23"
 
             Case "mV"
-                iUnit = "24"
+                sUnitCode = "24"
 
             Case "Ohm"
-                iUnit = "25"
+                sUnitCode = "25"
 
         End Select
 
-        Return iUnit
+        Return sUnitCode
     End Function
 
 End Module
