@@ -42,11 +42,11 @@ L0:
                 .ParityReplace = Byte.MinValue
                 .PortName = sSerialPort
                 .ReadBufferSize = 1024
-                .ReadTimeout = -1
+                .ReadTimeout = IO.Ports.SerialPort.InfiniteTimeout
                 .RtsEnable = True
                 .StopBits = IO.Ports.StopBits.Two
                 .WriteBufferSize = 512
-                .WriteTimeout = -1
+                .WriteTimeout = IO.Ports.SerialPort.InfiniteTimeout
                 .DiscardNull = False
                 .ReceivedBytesThreshold = 1
                 .Open()

@@ -11,6 +11,8 @@ Namespace Global.System.IO.Ports
     End Class
 
     Public Class SerialPort
+        Public Const InfiniteTimeout As Integer = -1
+
         Public Property BaudRate As Integer
         Public Property DataBits As Integer
         Public Property DtrEnable As Boolean
